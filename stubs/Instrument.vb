@@ -44,11 +44,7 @@ Module Instrument
     End Sub
 
     Sub ShowFrame(ByVal Frame() As Byte)
-        Dim Sum As Integer = 0
-        For I = 0 To 8
-            Sum = Sum + Frame(I)
-        Next
-        Dim Good As Boolean = Frame(9) = 255 - (Sum Mod 256)
+        Dim Good As Boolean = Frame(9) = Checksum(Frame, 8)
         Dim Value As Long = Frame(1) + Frame(2) * 256L + Frame(3) * 65536L + Frame(4) * 16777216L
         Dim Line As String = "checksum " & If(Good, "ok", "bad") & ", value " & Value & ", decimals " & Frame(5) & ", unit " & Frame(6)
         If (Frame(7) And &H80) <> 0 Then
@@ -77,6 +73,17 @@ Module Instrument
     End Sub
 
     ''' <summary>
+    ''' The checksum that ends both frames: 255 - (sum of bytes 0..Last mod 256).
+    ''' </summary>
+    Function Checksum(ByVal Data() As Byte, ByVal Last As Integer) As Byte
+        Dim Sum As Integer = 0
+        For I = 0 To Last
+            Sum = Sum + Data(I)
+        Next
+        Return 255 - (Sum Mod 256)
+    End Function
+
+    ''' <summary>
     ''' Reply: &amp;H8B, count in bytes 1-4 low first, gate-time index, checksum = 255 - (sum of
     ''' bytes 0..5 mod 256). The count is the counter input's frequency times the gate time.
     ''' </summary>
@@ -90,11 +97,7 @@ Module Instrument
             Reply(I) = (Count >> (8 * (I - 1))) And &HFF
         Next
         Reply(5) = GateIndex
-        Dim Sum As Integer = 0
-        For I = 0 To 5
-            Sum = Sum + Reply(I)
-        Next
-        Reply(6) = 255 - (Sum Mod 256)
+        Reply(6) = Checksum(Reply, 5)
         Port.Write(Reply, 0, 7)
         Port.Flush()
         Console.WriteLine("reply count " & Count & ", gate index " & GateIndex)
