@@ -34,7 +34,7 @@ End Class
 ''' Runs a form in a process of its own: for the Exit test, since Exit ends the whole process, or,
 ''' with an argument, to print the message that the start gives.
 ''' </summary>
-Module ExitDriver
+Module OwnProcess
     Sub Main(ByVal Args() As String)
         If Args.Length > 0 Then
             Console.Write(FormTests.Answer(Sub() FormTests.Shown()))
@@ -49,6 +49,8 @@ End Module
 Public Class FormTests
     Implements IClassFixture(Of SerialLine)
     ReadOnly Far As IO.Ports.SerialPort
+    ''' <summary>This test executable, whose Main runs a form in a process of its own.</summary>
+    Shared ReadOnly Executable As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FG109.Tests.exe")
 
     Public Sub New(ByVal Line As SerialLine)
         Far = Line.Far
@@ -139,7 +141,7 @@ Public Class FormTests
     <Fact>
     Sub Start_SaysSoWhenThereIsNoSerialPort()
         ' A mount namespace with an empty /dev has no serial port at all.
-        Dim Start As New ProcessStartInfo("unshare", "-m sh -c ""mount -t tmpfs none /dev && exec mono '" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FG109.Tests.exe") & "' start""") With {.UseShellExecute = False, .RedirectStandardOutput = True}
+        Dim Start As New ProcessStartInfo("unshare", "-m sh -c ""mount -t tmpfs none /dev && exec mono '" & Executable & "' start""") With {.UseShellExecute = False, .RedirectStandardOutput = True}
         Using Child = Process.Start(Start)
             Assert.Equal("No Serial Communication Port can use!", Child.StandardOutput.ReadToEnd())
         End Using
@@ -369,7 +371,7 @@ Public Class FormTests
 
     <Fact>
     Sub Exit_EndsTheProgram()
-        Using Child = Process.Start("mono", """" & IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "FG109.Tests.exe") & """")
+        Using Child = Process.Start("mono", """" & Executable & """")
             Assert.True(Child.WaitForExit(30000))
             Assert.Equal(0, Child.ExitCode)
         End Using
