@@ -346,7 +346,13 @@ Public Class FG103Form
             RS232.DataBits = 8
             RS232.StopBits = IO.Ports.StopBits.One
             MsgBox("Open Serial Communication Port " & ComPortComboBox.SelectedItem.ToString & "!", vbInformation, "Function Generator")
-            RS232.Open()
+            Try
+                RS232.Open()
+            Catch ex As Exception
+                ' The port is in use or gone: say so and stay closed.
+                MsgBox(ex.Message, vbCritical, "Function Generator")
+                Exit Sub
+            End Try
             CmpOnMenu.Text = "Com Close"
             FGGroupBox.Enabled = True
         Else
@@ -580,10 +586,11 @@ Err:
         End If
         Dim RData(RS232.BytesToRead - 1) As Byte
         Dim rcount As Integer
-        rcount = RS232.Read(RData, 0, RS232.BytesToRead)
+        rcount = RS232.Read(RData, 0, RData.Length)
         If rcount = 0 Then
             Exit Sub
         End If
+        ReDim Preserve RData(rcount - 1)
         For Each RChar As Byte In RData
             Dim ReadByte As Byte = RChar.ToString
             ' A non-header byte while waiting for &H8B ends this tick, and the rest of the chunk
@@ -599,6 +606,8 @@ Err:
                 ReadData(ReadIndex) = ReadByte
                 ReadIndex = ReadIndex + 1
             End If
+            ' A complete reply also ends this tick, and the rest of the chunk is dropped.
+            If ReadIndex = 7 Then Exit For
         Next
         Application.DoEvents()
         ' Only exactly 7 collected bytes are decoded. A partial frame carries over to the next

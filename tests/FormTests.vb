@@ -185,6 +185,16 @@ Public Class FormTests
             Assert.False(Form.Timer1.Enabled)
             Assert.False(Form.FGGroupBox.Enabled)
             Assert.Equal("Com Open", Form.CmpOnMenu.Text)
+            ' The chosen port unplugged before Com Open: the form says so and stays closed.
+            IO.File.Move(SerialLine.PortName, SerialLine.PortName & ".away")
+            Try
+                Assert.NotEqual("Open Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
+            Finally
+                IO.File.Move(SerialLine.PortName & ".away", SerialLine.PortName)
+            End Try
+            Assert.False(Form.RS232.IsOpen)
+            Assert.False(Form.FGGroupBox.Enabled)
+            Assert.Equal("Com Open", Form.CmpOnMenu.Text)
         End Using
     End Sub
 
@@ -329,6 +339,12 @@ Public Class FormTests
             Assert.Equal(&H60, Frame()(7))
             Reply(1250, 7)
             Assert.Equal(" 800 uS", Shows(Form))
+            ' Two replies in one poll: the first is shown and the next reply still gets through.
+            Reply(2000, 7)
+            Reply(4000, 7)
+            Assert.Equal(" 500 uS", Shows(Form))
+            Reply(500, 7)
+            Assert.Equal(" 2 mS", Shows(Form))
         End Using
     End Sub
 
