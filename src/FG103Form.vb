@@ -394,15 +394,21 @@ Public Class FG103Form
             Dim Frq As Double = FreqVal
             ' Scales the typed number until it is whole, counting the steps in Dec. For example,
             ' 1.25 gives 12.5, then 125, so Dec = 2 and Value = 125.
-            For I = 0 To 5
-                Value = Math.Truncate(Frq)
-                If Frq = Value Then
-                    Dec = I
-                    I = 6
-                Else
-                    Frq = Frq * 10
-                End If
-            Next
+            Try
+                For I = 0 To 5
+                    Value = Math.Truncate(Frq)
+                    If Frq = Value Then
+                        Dec = I
+                        I = 6
+                    Else
+                        Frq = Frq * 10
+                    End If
+                Next
+            Catch ex As OverflowException
+                ' A negative number, or one too large for Value.
+                MsgBox("Frequency Out of Range!", vbExclamation, "Function Generator")
+                GoTo Err
+            End Try
             ' Rebuilds the value in Hz for the range check. For example, 125 kHz with Dec = 2
             ' gives 125 * 1000 / 100 = 1250 Hz.
             Frq = Value
@@ -502,15 +508,22 @@ Err:
         FGGroupBox.Enabled = False
         Dim FreqVal As Double = Val(FrequencyValue.Text)
         Frq = FreqVal
-        For I = 0 To 5
-            Value = Math.Truncate(Frq)
-            If Frq = Value Then
-                Dec = I
-                I = 6
-            Else
-                Frq = Frq * 10
-            End If
-        Next
+        Try
+            For I = 0 To 5
+                Value = Math.Truncate(Frq)
+                If Frq = Value Then
+                    Dec = I
+                    I = 6
+                Else
+                    Frq = Frq * 10
+                End If
+            Next
+        Catch ex As OverflowException
+            ' A negative number, or one too large for Value.
+            MsgBox("Frequency Out of Range!", vbExclamation, "Function Generator")
+            FGGroupBox.Enabled = True
+            Exit Sub
+        End Try
         Frq = Value
         If Unit > &H0 Then
             For I = 1 To Unit

@@ -223,6 +223,11 @@ Public Class FormTests
                 Assert.Equal(C.Item1, Form.WaveLabel.Text)
                 NothingSent()
             Next
+            ' A negative number is refused too, and the controls come back.
+            Form.FrequencyValue.Text = "-1"
+            Assert.Equal("Frequency Out of Range!", Answer(AddressOf Form.EnterButton.PerformClick))
+            Assert.True(Form.FGGroupBox.Enabled)
+            NothingSent()
         End Using
     End Sub
 
@@ -301,6 +306,11 @@ Public Class FormTests
             Frame()
             Assert.Equal("Frequency Out of Range!", Answer(AddressOf Form.WaveButton.PerformClick))
             Assert.Equal("Square", Form.WaveLabel.Text)
+            NothingSent()
+            ' So is a number too large for the frame's value.
+            Form.FrequencyValue.Text = "5000000000"
+            Assert.Equal("Frequency Out of Range!", Answer(AddressOf Form.HzButton.PerformClick))
+            Assert.True(Form.FGGroupBox.Enabled)
             NothingSent()
         End Using
     End Sub
