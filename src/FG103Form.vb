@@ -332,8 +332,9 @@ Public Class FG103Form
     End Sub
 
     Private Sub CmpOnMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmpOnMenu.Click
-        ' "None" is the combo box's initial text, which means no port has been chosen.
-        If ComPortComboBox.Text = "None" Then
+        ' "None" is the combo box's initial text, which means no port has been chosen. A name typed
+        ' into the box is no chosen port either, so it cannot be opened.
+        If ComPortComboBox.Text = "None" Or (RS232.IsOpen = False And ComPortComboBox.SelectedItem Is Nothing) Then
             MsgBox("No Serial Communication Port be Selected!", vbCritical, "Function Generator")
             Exit Sub
         End If
@@ -359,7 +360,7 @@ Public Class FG103Form
             RS232.Close()
             ' Stop polling so Tick no longer reads the port.
             Timer1.Enabled = False
-            MsgBox("Close Serial Communication Port " & ComPortComboBox.SelectedItem.ToString & "!", vbInformation, "Function Generator")
+            MsgBox("Close Serial Communication Port " & RS232.PortName & "!", vbInformation, "Function Generator")
             CmpOnMenu.Text = "Com Open"
             FGGroupBox.Enabled = False
         End If

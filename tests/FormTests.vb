@@ -163,6 +163,9 @@ Public Class FormTests
             Form.ComPortSelectToolStripMenuItem.ShowDropDown()
             Assert.Equal("Must Select A COM Port!", Answer(AddressOf Form.ComPortSelectToolStripMenuItem.HideDropDown))
             Assert.Equal("No Serial Communication Port be Selected!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
+            ' A name typed into the box is not a chosen port either.
+            Form.ComPortComboBox.Text = "/dev/ttyUSB9"
+            Assert.Equal("No Serial Communication Port be Selected!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
             Assert.False(Form.RS232.IsOpen)
         End Using
     End Sub
@@ -180,12 +183,15 @@ Public Class FormTests
             Assert.True(Form.FGGroupBox.Enabled)
             Form.CounterButton.PerformClick()
             Frame()
+            ' A name typed into the box after opening: Com Close still closes the open port.
+            Form.ComPortComboBox.SelectedIndex = -1
             Assert.Equal("Close Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
             Assert.False(Form.RS232.IsOpen)
             Assert.False(Form.Timer1.Enabled)
             Assert.False(Form.FGGroupBox.Enabled)
             Assert.Equal("Com Open", Form.CmpOnMenu.Text)
             ' The chosen port unplugged before Com Open: the form says so and stays closed.
+            Form.ComPortComboBox.SelectedItem = SerialLine.PortName
             IO.File.Move(SerialLine.PortName, SerialLine.PortName & ".away")
             Try
                 Assert.NotEqual("Open Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
