@@ -391,8 +391,7 @@ Public Class FG103Form
             DutyValueLabel.BackColor = Color.LightGray
             Value = DutyValue
         Else
-            Dim FreqVal As Double = Val(FrequencyValue.Text)
-            Dim Frq As Double = FreqVal
+            Dim Frq As Double = Val(FrequencyValue.Text)
             ' Scales the typed number until it is whole, counting the steps in Dec. For example,
             ' 1.25 gives 12.5, then 125, so Dec = 2 and Value = 125.
             Try
@@ -507,8 +506,7 @@ Err:
         Dim Frq As Double
         Dim Temp As Byte
         FGGroupBox.Enabled = False
-        Dim FreqVal As Double = Val(FrequencyValue.Text)
-        Frq = FreqVal
+        Frq = Val(FrequencyValue.Text)
         Try
             For I = 0 To 5
                 Value = Math.Truncate(Frq)
