@@ -603,8 +603,7 @@ Err:
             Exit Sub
         End If
         ReDim Preserve RData(rcount - 1)
-        For Each RChar As Byte In RData
-            Dim ReadByte As Byte = RChar.ToString
+        For Each ReadByte As Byte In RData
             ' A non-header byte while waiting for &H8B ends this tick, and the rest of the chunk
             ' just read is dropped.
             If ReadIndex = 0 Then
