@@ -27,7 +27,7 @@ Partial Class FG103Form
         Me.MenuStrip1 = New System.Windows.Forms.MenuStrip()
         Me.ComPortSelectToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ComPortComboBox = New System.Windows.Forms.ToolStripComboBox()
-        Me.CmpOnMenu = New System.Windows.Forms.ToolStripMenuItem()
+        Me.ComOpenMenu = New System.Windows.Forms.ToolStripMenuItem()
         Me.AboutToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.ToolStripMenuItem1 = New System.Windows.Forms.ToolStripMenuItem()
         Me.FGGroupBox = New System.Windows.Forms.GroupBox()
@@ -70,7 +70,7 @@ Partial Class FG103Form
         '
         'MenuStrip1
         '
-        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ComPortSelectToolStripMenuItem, Me.CmpOnMenu, Me.AboutToolStripMenuItem})
+        Me.MenuStrip1.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ComPortSelectToolStripMenuItem, Me.ComOpenMenu, Me.AboutToolStripMenuItem})
         Me.MenuStrip1.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip1.Name = "MenuStrip1"
         Me.MenuStrip1.Size = New System.Drawing.Size(805, 24)
@@ -90,11 +90,11 @@ Partial Class FG103Form
         Me.ComPortComboBox.Size = New System.Drawing.Size(75, 20)
         Me.ComPortComboBox.Text = "None"
         '
-        'CmpOnMenu
+        'ComOpenMenu
         '
-        Me.CmpOnMenu.Name = "CmpOnMenu"
-        Me.CmpOnMenu.Size = New System.Drawing.Size(68, 20)
-        Me.CmpOnMenu.Text = "Com Open"
+        Me.ComOpenMenu.Name = "ComOpenMenu"
+        Me.ComOpenMenu.Size = New System.Drawing.Size(68, 20)
+        Me.ComOpenMenu.Text = "Com Open"
         '
         'AboutToolStripMenuItem
         '
@@ -429,7 +429,7 @@ Partial Class FG103Form
     Friend WithEvents ComPortSelectToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ComPortComboBox As System.Windows.Forms.ToolStripComboBox
-    Friend WithEvents CmpOnMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ComOpenMenu As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents FGGroupBox As System.Windows.Forms.GroupBox
     Friend WithEvents FG103Panel As System.Windows.Forms.Panel
     Friend WithEvents HzButton As System.Windows.Forms.Button

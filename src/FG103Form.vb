@@ -331,7 +331,7 @@ Public Class FG103Form
         SendData(0) = &H89
     End Sub
 
-    Private Sub CmpOnMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles CmpOnMenu.Click
+    Private Sub ComOpenMenu_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles ComOpenMenu.Click
         ' "None" is the combo box's initial text, which means no port has been chosen. A name typed
         ' into the box is no chosen port either, so it cannot be opened.
         If ComPortComboBox.Text = "None" Or (RS232.IsOpen = False And ComPortComboBox.SelectedItem Is Nothing) Then
@@ -354,14 +354,14 @@ Public Class FG103Form
                 MsgBox(ex.Message, vbCritical, "Function Generator")
                 Exit Sub
             End Try
-            CmpOnMenu.Text = "Com Close"
+            ComOpenMenu.Text = "Com Close"
             FGGroupBox.Enabled = True
         Else
             RS232.Close()
             ' Stop polling so Tick no longer reads the port.
             Timer1.Enabled = False
             MsgBox("Close Serial Communication Port " & RS232.PortName & "!", vbInformation, "Function Generator")
-            CmpOnMenu.Text = "Com Open"
+            ComOpenMenu.Text = "Com Open"
             FGGroupBox.Enabled = False
         End If
     End Sub

@@ -88,7 +88,7 @@ Public Class FormTests
     Shared Function Opened() As FG103Form
         Dim Form As FG103Form = Shown()
         Form.ComPortComboBox.SelectedItem = SerialLine.PortName
-        Answer(AddressOf Form.CmpOnMenu.PerformClick)
+        Answer(AddressOf Form.ComOpenMenu.PerformClick)
         Return Form
     End Function
 
@@ -162,10 +162,10 @@ Public Class FormTests
         Using Form = Shown()
             Form.ComPortSelectToolStripMenuItem.ShowDropDown()
             Assert.Equal("Must Select A COM Port!", Answer(AddressOf Form.ComPortSelectToolStripMenuItem.HideDropDown))
-            Assert.Equal("No Serial Communication Port be Selected!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
+            Assert.Equal("No Serial Communication Port be Selected!", Answer(AddressOf Form.ComOpenMenu.PerformClick))
             ' A name typed into the box is not a chosen port either.
             Form.ComPortComboBox.Text = "/dev/ttyUSB9"
-            Assert.Equal("No Serial Communication Port be Selected!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
+            Assert.Equal("No Serial Communication Port be Selected!", Answer(AddressOf Form.ComOpenMenu.PerformClick))
             Assert.False(Form.RS232.IsOpen)
         End Using
     End Sub
@@ -174,7 +174,7 @@ Public Class FormTests
     Sub ComOpen_Opens115200Odd_AndComCloseStopsPolling()
         Using Form = Shown()
             Form.ComPortComboBox.SelectedItem = SerialLine.PortName
-            Assert.Equal("Open Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
+            Assert.Equal("Open Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.ComOpenMenu.PerformClick))
             Assert.True(Form.RS232.IsOpen)
             Assert.Equal(115200, Form.RS232.BaudRate)
             Assert.Equal(8, Form.RS232.DataBits)
@@ -185,22 +185,22 @@ Public Class FormTests
             Frame()
             ' A name typed into the box after opening: Com Close still closes the open port.
             Form.ComPortComboBox.SelectedIndex = -1
-            Assert.Equal("Close Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
+            Assert.Equal("Close Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.ComOpenMenu.PerformClick))
             Assert.False(Form.RS232.IsOpen)
             Assert.False(Form.Timer1.Enabled)
             Assert.False(Form.FGGroupBox.Enabled)
-            Assert.Equal("Com Open", Form.CmpOnMenu.Text)
+            Assert.Equal("Com Open", Form.ComOpenMenu.Text)
             ' The chosen port unplugged before Com Open: the form says so and stays closed.
             Form.ComPortComboBox.SelectedItem = SerialLine.PortName
             IO.File.Move(SerialLine.PortName, SerialLine.PortName & ".away")
             Try
-                Assert.NotEqual("Open Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.CmpOnMenu.PerformClick))
+                Assert.NotEqual("Open Serial Communication Port " & SerialLine.PortName & "!", Answer(AddressOf Form.ComOpenMenu.PerformClick))
             Finally
                 IO.File.Move(SerialLine.PortName & ".away", SerialLine.PortName)
             End Try
             Assert.False(Form.RS232.IsOpen)
             Assert.False(Form.FGGroupBox.Enabled)
-            Assert.Equal("Com Open", Form.CmpOnMenu.Text)
+            Assert.Equal("Com Open", Form.ComOpenMenu.Text)
         End Using
     End Sub
 
